@@ -560,6 +560,24 @@ Public Class AppCommon
 
     End Function
 
+    ''' <summary>
+    ''' Fills a Denma, Seiseki or Syussoba from a row of its table: each field takes the column of
+    ''' its name, "no" takes raceNo and "name" raceName. A NULL or missing column leaves the field
+    ''' as it is.
+    ''' </summary>
+    Public Shared Function ToRecord(Of T As Structure)(ByVal row As DataRow) As T
+        Dim record As ValueType = New T
+        For Each field As FieldInfo In GetType(T).GetFields()
+            Dim column As String = field.Name
+            If column = "no" Then column = "raceNo"
+            If column = "name" Then column = "raceName"
+            If row.Table.Columns.Contains(column) AndAlso Not IsDBNull(row(column)) Then
+                field.SetValue(record, Convert.ChangeType(row(column), field.FieldType))
+            End If
+        Next
+        Return CType(record, T)
+    End Function
+
     '出馬表データ
     Public Structure Denma
         ''' <summary>
