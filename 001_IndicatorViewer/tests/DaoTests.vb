@@ -1,0 +1,28 @@
+Public Class DaoTests
+
+    <Fact>
+    Public Sub StatementsRunInOneTransactionAndRollBackOnError()
+        Viewer.Run(
+            Sub()
+                Dim dao As SQLiteDAO = New AppCommon().DAO
+                Dim sqls As New ArrayList From {
+                    New Object() {"INSERT INTO memo VALUES (?, ?, ?, ?, ?, ?)", "", "2026-01-05", "06", "01", "yoso", "kekka"},
+                    "INSERT INTO no_such_table VALUES (1)"}
+                Assert.ThrowsAny(Of Exception)(Sub() dao.ExecuteNonQuerys(sqls))
+                Assert.Equal(0, dao.ExecuteQuery("SELECT * FROM memo WHERE date = ?", "2026-01-05").Tables(0).Rows.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDatabaseOpensOnlyWithItsPassword()
+        Viewer.Run(
+            Sub()
+                Using conn As New SQLite.SQLiteConnection("Data Source=" & New AppCommon().DBFileName)
+                    conn.Open()
+                    Dim cmd As New SQLite.SQLiteCommand("SELECT * FROM config", conn)
+                    Assert.Throws(Of SQLite.SQLiteException)(Function() cmd.ExecuteScalar())
+                End Using
+            End Sub)
+    End Sub
+
+End Class

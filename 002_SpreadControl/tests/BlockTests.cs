@@ -1,0 +1,86 @@
+using System.ComponentModel;
+using System.ComponentModel.Design.Serialization;
+using SpreadControl;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace SpreadControl.Tests
+{
+	public class BlockTests
+	{
+		// A 3 x 3 grid of 50 x 20 cells under a 12-pixel column header, with no row header.
+		private static SpreadControl NewGrid()
+		{
+			SpreadControl grid = new SpreadControl();
+			grid.SetBounds(0, 0, 300, 200);
+			grid.Columns = 3;
+			grid.Rows = 3;
+			grid.RowHeadersVisible = false;
+			grid.ColumnHeaderHeight = 12;
+			for (int i = 0; i < 3; i++)
+			{
+				grid.Column[i].PreferredColumnWidth = 50;
+				grid.Column[i].PreferredRowHeight = 12;
+				grid.Row[i].PreferredRowHeight = 20;
+			}
+			return grid;
+		}
+
+		[Fact]
+		public void HitTestAnswersCellsHeadersAndTheTopLeftOfAMergedBlock()
+		{
+			SpreadControl grid = NewGrid();
+			grid.BlockRange.Add(new CellRange(1, 0, 2, 1));
+
+			HitTestInfo inBlock = grid.HitTest(130, 40);
+			Assert.Equal(new[] { 1, 0 }, new[] { inBlock.Column, inBlock.Row });
+			Assert.Equal(HitTestType.Cell, inBlock.Type);
+
+			HitTestInfo outside = grid.HitTest(130, 60);
+			Assert.Equal(new[] { 2, 2 }, new[] { outside.Column, outside.Row });
+
+			Assert.Equal(HitTestType.ColumnHeader, grid.HitTest(10, 5).Type);
+			Assert.Equal(HitTestType.None, grid.HitTest(10, 100).Type);
+		}
+
+		[Fact]
+		public void AddingABlockRaisesPropertyChange()
+		{
+			CellRangeCollection blocks = new CellRangeCollection();
+			int changes = 0;
+			blocks.PropertyChange += delegate { changes++; };
+
+			blocks.Add(new CellRange(0, 0, 1, 1));
+
+			Assert.Equal(1, changes);
+			Assert.Single(blocks);
+		}
+
+		[Fact]
+		public void DrawingABlockClampsItToTheGrid()
+		{
+			SpreadControl grid = NewGrid();
+			CellRange block = new CellRange(1, 1, 9, 9);
+			grid.BlockRange.Add(block);
+
+			grid[1, 1] = "merged";
+
+			Assert.Equal(new[] { 2, 2 }, new[] { block.Right, block.Bottom });
+			Assert.True(block.Contains(2, 2));
+			Assert.False(block.Contains(0, 2));
+		}
+
+		[Fact]
+		public void ConverterWritesTheBlockAsTextAndAsItsConstructor()
+		{
+			TypeConverter converter = TypeDescriptor.GetConverter(typeof(CellRange));
+			CellRange block = new CellRange(1, 2, 3, 4);
+
+			Assert.Equal("1,2-3,4", converter.ConvertTo(block, typeof(string)));
+			InstanceDescriptor descriptor = (InstanceDescriptor)converter.ConvertTo(block, typeof(InstanceDescriptor));
+			CellRange copy = (CellRange)descriptor.Invoke();
+			Assert.Equal("1,2-3,4", converter.ConvertTo(copy, typeof(string)));
+		}
+	}
+}
