@@ -73,6 +73,8 @@ Public Class General
         '受信して表示
         Dim sr As New System.IO.StreamReader(resStream, enc)
         Dim html As String = sr.ReadToEnd()
+        '応答を閉じて接続を返す(閉じないと同じホストへの3回目の要求が待ち続ける)
+        res.Close()
 
         Return html
 

@@ -19,7 +19,9 @@ Partial Class frmShow
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.grid = New SpreadControl.SpreadControl()
+        Me.menuGrid = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.SuspendLayout()
         '
         'grid
@@ -31,6 +33,10 @@ Partial Class frmShow
         Me.grid.RowHeadersVisible = False
         Me.grid.Size = New System.Drawing.Size(900, 400)
         Me.grid.TabIndex = 0
+        '
+        'menuGrid
+        '
+        Me.menuGrid.Name = "menuGrid"
         '
         'frmShow
         '
@@ -44,4 +50,5 @@ Partial Class frmShow
 
     End Sub
     Friend WithEvents grid As SpreadControl.SpreadControl
+    Friend WithEvents menuGrid As System.Windows.Forms.ContextMenuStrip
 End Class

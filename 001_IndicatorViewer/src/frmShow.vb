@@ -14,6 +14,7 @@ Public Class frmShow
     Private Const ColOdds As Integer = 10
     Private Const ColWeight As Integer = 11
     Private Const ColKekka As Integer = 12
+    Private Const WhereRace As String = " WHERE date = ? AND place = ? AND raceNo = ?"
 
     Private _appCommon As AppCommon
     Private _denma As AppCommon.Denma
@@ -44,7 +45,7 @@ Public Class frmShow
     Private Sub frmShow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Text = New ChildFormsMenuItem(Me).Text
 
-        For Each row As DataRow In Query("SELECT * FROM syussoba WHERE date = ? AND place = ? AND raceNo = ? ORDER BY umaNo", _denma.date.ToString("yyyy-MM-dd"), _denma.place, _denma.no)
+        For Each row As DataRow In Query("SELECT * FROM syussoba" & WhereRace & " ORDER BY umaNo", RaceKey())
             Dim runner As AppCommon.Syussoba = AppCommon.ToRecord(Of AppCommon.Syussoba)(row)
             Dim past As DataRowCollection = Query("SELECT * FROM seiseki WHERE umaCode = ? AND date < ? ORDER BY date DESC LIMIT " & NumPast, runner.umaCode, _denma.date.ToString("yyyy-MM-dd"))
             runner.numSeiseki = past.Count
@@ -65,12 +66,16 @@ Public Class frmShow
         Next
         For r As Integer = 0 To grid.Rows - 1
             grid.Row(r).PreferredRowHeight = 44
+            grid(r, ColUmaNo) = _runners(r).umaNo
+            grid(r, ColUmaName) = _runners(r).umaName
+            grid(r, ColKisyu) = _runners(r).kisyuName
+            grid(r, ColIdx) = _runners(r).idxTotal.ToString("0.0")
         Next
         DrawGrid()
     End Sub
 
     ''' <summary>
-    ''' Draws the table with the current settings: the past races in the order SeisekiRight
+    ''' Draws the marks, and with the current settings the past races in the order SeisekiRight
     ''' gives, their background by turf, dirt or 狙い馬, and each row's text colour by the rank of
     ''' its index in the race.
     ''' </summary>
@@ -84,12 +89,8 @@ Public Class frmShow
 
         For r As Integer = 0 To _runners.Count - 1
             Dim runner As AppCommon.Syussoba = _runners(r)
-            Dim mark As DataRowCollection = Query("SELECT mark FROM mark WHERE date = ? AND place = ? AND raceNo = ? AND umaNo = ?", _denma.date.ToString("yyyy-MM-dd"), _denma.place, _denma.no, runner.umaNo)
+            Dim mark As DataRowCollection = Query("SELECT mark FROM mark" & WhereRace & " AND umaNo = ?", RaceKey(runner.umaNo))
             grid(r, ColMark) = If(mark.Count > 0, mark(0)("mark").ToString, "")
-            grid(r, ColUmaNo) = runner.umaNo
-            grid(r, ColUmaName) = runner.umaName
-            grid(r, ColKisyu) = runner.kisyuName
-            grid(r, ColIdx) = runner.idxTotal.ToString("0.0")
 
             For k As Integer = 0 To NumPast - 1
                 Dim c As Integer = PastColumn(k)
@@ -145,6 +146,152 @@ Public Class frmShow
     ''' </summary>
     Private Function PastColumn(ByVal k As Integer) As Integer
         Return If(My.Settings.SeisekiRight, ColPast + NumPast - 1 - k, ColPast + k)
+    End Function
+
+    ''' <summary>
+    ''' Builds the right-click menu of the cell under the mouse: the runner's row, the past race of
+    ''' the cell if it shows one, and the race.
+    ''' </summary>
+    Private Sub grid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grid.MouseUp
+        Dim hit As SpreadControl.HitTestInfo = grid.HitTest(e.X, e.Y)
+        If e.Button <> MouseButtons.Right OrElse hit.Type <> SpreadControl.HitTestType.Cell Then Return
+        Dim runner As AppCommon.Syussoba = _runners(hit.Row)
+        menuGrid.Items.Clear()
+
+        Dim marks As New ToolStripMenuItem("印")
+        For Each value As String In New String() {"◎", "○", "▲", "△", "注", "消", ""}
+            Dim mark As String = value
+            marks.DropDownItems.Add(If(mark = "", "印を消す", mark), Nothing, Sub() Store("mark", mark, RaceKey(runner.umaNo)))
+        Next
+        menuGrid.Items.Add(marks)
+        menuGrid.Items.Add(New GridMenuItemGoogleSearch(runner.umaName))
+        menuGrid.Items.Add(New GridMenuItemGoogleSearch(runner.kisyuName))
+
+        Dim past As AppCommon.Seiseki? = SeisekiAt(hit.Row, hit.Column)
+        If past.HasValue Then
+            menuGrid.Items.Add(New ToolStripSeparator)
+            menuGrid.Items.Add(New GridMenuDspResult(past.Value, _denma, _appCommon))
+            menuGrid.Items.Add(New GridMenuItemJRV(past.Value, True, past.Value.umaNo))
+            menuGrid.Items.Add(New GridMenuItemJRV(past.Value, False, past.Value.umaNo))
+            menuGrid.Items.Add(New GridMenuItemNetKeibaSeiseki(past.Value))
+            menuGrid.Items.Add(New GridMenuItemYahooSeiseki(past.Value))
+            menuGrid.Items.Add(New GridMenuItemNiftySeiseki(past.Value))
+            menuGrid.Items.Add(New GridMenuItemKeibaYosoDYoso(past.Value))
+        End If
+
+        menuGrid.Items.Add(New ToolStripSeparator)
+        menuGrid.Items.Add("メモ", Nothing, Sub() ShowMemo())
+        Dim jishindo As New ToolStripMenuItem("自信度")
+        For Each value As String In New String() {"A", "B", "C", "D", "E", ""}
+            Dim level As String = value
+            jishindo.DropDownItems.Add(If(level = "", "自信度を消す", level), Nothing, Sub() Store("jishindo", level, RaceKey()))
+        Next
+        menuGrid.Items.Add(jishindo)
+        menuGrid.Items.Add("競馬予想Ｄに予想登録", Nothing, Sub() RegisterYosoD())
+        menuGrid.Items.Add(New GridMenuDspResult(_denma, _appCommon))
+        menuGrid.Items.Add(New GridMenuItemJRV(_denma, True))
+        menuGrid.Items.Add(New GridMenuItemJRV(_denma, False))
+        menuGrid.Items.Add(New GridMenuItemNetKeibaSeiseki(_denma))
+        menuGrid.Items.Add(New GridMenuItemYahooSeiseki(_denma))
+        menuGrid.Items.Add(New GridMenuItemNiftySeiseki(_denma))
+        menuGrid.Items.Add(New GridMenuItemKeibaYosoDYoso(_denma))
+        menuGrid.Items.Add("JRAから単勝・馬体重・騎手を取得", Nothing, Sub() FetchJra(JraHp.EnumType.Denma))
+        menuGrid.Items.Add("JRAから着順を取得", Nothing, Sub() FetchJra(JraHp.EnumType.Seiseki))
+        menuGrid.Show(grid, e.Location)
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the row of the key in the mark or jishindo table by the value, or deletes it when
+    ''' the value is empty, and draws the table again.
+    ''' </summary>
+    Private Sub Store(ByVal table As String, ByVal value As String, ByVal key() As Object)
+        Dim sqls As New ArrayList
+        sqls.Add(New Object() {"DELETE FROM " & table & WhereRace & If(key.Length > 3, " AND umaNo = ?", "")}.Concat(key).ToArray())
+        If value <> "" Then
+            Dim values() As Object = New Object() {Now.ToString("yyyy-MM-dd HH:mm:ss")}.Concat(key).Concat(New Object() {value}).ToArray()
+            sqls.Add(New Object() {"INSERT INTO " & table & " VALUES (" & String.Join(", ", Enumerable.Repeat("?", values.Length)) & ")"}.Concat(values).ToArray())
+        End If
+        _appCommon.DAO.ExecuteNonQuerys(sqls)
+        DrawGrid()
+    End Sub
+
+    Private Sub ShowMemo()
+        Using frm As New frmMemo
+            frm.AppCommonObject = _appCommon
+            frm.RaceDate = _denma.date
+            frm.Place = _denma.place
+            frm.No = _denma.no
+            Dim memo As DataRowCollection = Query("SELECT yoso, kekka FROM memo" & WhereRace, RaceKey())
+            If memo.Count > 0 Then
+                frm.YosoMemo = memo(0)("yoso").ToString
+                frm.KekkaMemo = memo(0)("kekka").ToString
+            End If
+            For Each runner As AppCommon.Syussoba In _runners
+                frm.Bamei = runner.umaName
+            Next
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Logs in to 競馬予想Ｄ first when no one is logged in, then shows the race's prediction form.
+    ''' </summary>
+    Private Sub RegisterYosoD()
+        If _appCommon.YosoDLoginId = "" Then
+            Using login As New frmYosoLogin
+                login.AppCommonObject = _appCommon
+                If login.ShowDialog(Me) <> DialogResult.OK Then Return
+            End Using
+        End If
+        Using frm As New frmYosoD
+            frm.AppCommonObject = _appCommon
+            frm.RaceDate = _denma.date
+            frm.Place = _denma.place
+            frm.No = _denma.no
+            frm.RaceName = _denma.name
+            If frm.Init() Then
+                frm.ShowDialog(Me)
+            Else
+                MessageBox.Show(frm.ErrorMsg)
+            End If
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Fetches the race from the JRA pages: the odds, weights and jockeys of its card, or its
+    ''' finishing order, into their columns by horse number. An error goes to the error dialog.
+    ''' </summary>
+    Private Sub FetchJra(ByVal type As JraHp.EnumType)
+        Try
+            Dim hp As New JraHp(type)
+            Dim year As String = _denma.date.ToString("yyyy")
+            Dim html As String = hp.GetMenuPage()
+            html = hp.GetListPage(html, year, _denma.place, _denma.kaiji, _denma.nichiji)
+            html = hp.GetContentsPage(html, year, _denma.place, _denma.kaiji, _denma.nichiji, _denma.no)
+            If type = JraHp.EnumType.Denma Then
+                Fill(ColOdds, hp.GetRealTimeData(html, JraHp.EnumRealTimeData.Odds))
+                Fill(ColWeight, hp.GetRealTimeData(html, JraHp.EnumRealTimeData.Weight))
+                Fill(ColKisyu, hp.GetRealTimeData(html, JraHp.EnumRealTimeData.Kisyu))
+            Else
+                Fill(ColKekka, hp.GetRealTimeData(html, JraHp.EnumRealTimeData.Kekka))
+            End If
+        Catch ex As Exception
+            General.ShowException(ex, Reflection.Assembly.GetExecutingAssembly())
+        End Try
+    End Sub
+
+    Private Sub Fill(ByVal column As Integer, ByVal data() As String)
+        For r As Integer = 0 To _runners.Count - 1
+            Dim i As Integer = CInt(_runners(r).umaNo) - 1
+            If data IsNot Nothing AndAlso i < data.Length AndAlso data(i) IsNot Nothing Then grid(r, column) = data(i)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The values of WhereRace for this race, then the others given.
+    ''' </summary>
+    Private Function RaceKey(ByVal ParamArray others() As Object) As Object()
+        Return New Object() {_denma.date.ToString("yyyy-MM-dd"), _denma.place, _denma.no}.Concat(others).ToArray()
     End Function
 
     Private Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As DataRowCollection

@@ -75,7 +75,7 @@ Friend Module Viewer
     ''' </summary>
     Friend Sub Press(ByVal parent As Control, ByVal text As String)
         For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Text = text Then
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = text Then
                 CType(c, Button).PerformClick()
                 Return
             End If
@@ -111,6 +111,36 @@ Friend Module Viewer
 
     Friend Function Hex(ByVal setting As String) As Color
         Return ColorTranslator.FromHtml("#" & setting)
+    End Function
+
+    ''' <summary>
+    ''' Right-clicks a cell of the index table and clicks the menu item at that path of texts.
+    ''' </summary>
+    Friend Sub Choose(ByVal card As frmShow, ByVal row As Integer, ByVal column As Integer, ByVal ParamArray path() As String)
+        Dim x As Integer = Enumerable.Range(0, column).Sum(Function(c) card.grid.Column(c).PreferredColumnWidth) + 5
+        Dim y As Integer = card.grid.ColumnHeaderHeight + Enumerable.Range(0, row).Sum(Function(r) card.grid.Row(r).PreferredRowHeight) + 5
+        Raise(card.grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, x, y, 0))
+        Dim items As ToolStripItemCollection = card.menuGrid.Items
+        For i As Integer = 0 To path.Length - 2
+            items = CType(items.Cast(Of ToolStripItem)().First(Function(item) item.Text = path(i)), ToolStripMenuItem).DropDownItems
+        Next
+        card.menuGrid.Close()
+        items.Cast(Of ToolStripItem)().First(Function(item) item.Text.StartsWith(path(path.Length - 1))).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The URLs that the stand-in browser was given since the log was last cleared.
+    ''' </summary>
+    Friend Function BrowsedUrls(ByVal count As Integer) As String()
+        Dim log As String = Environment.GetEnvironmentVariable("BROWSER_LOG")
+        For i As Integer = 1 To 100
+            If IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Length >= count Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Dim urls() As String = If(IO.File.Exists(log), IO.File.ReadAllLines(log), New String() {})
+        IO.File.Delete(log)
+        Return urls
     End Function
 
 End Module

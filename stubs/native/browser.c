@@ -11,15 +11,18 @@
 #include <sys/stat.h>
 #include <unistd.h>
 
-static int is_url(const char *path)
+/* Where the URL starts in the path (Mono may have put the working folder before it), or NULL. */
+static const char *url_in(const char *path)
 {
-	return path && (strstr(path, "http://") || strstr(path, "https://"));
+	const char *http = path ? strstr(path, "http://") : NULL;
+	const char *https = path ? strstr(path, "https://") : NULL;
+	return http && (!https || http < https) ? http : https;
 }
 
 int access(const char *path, int mode)
 {
 	static int (*real)(const char *, int);
-	if (is_url(path))
+	if (url_in(path))
 		return 0;
 	if (!real)
 		real = dlsym(RTLD_NEXT, "access");
@@ -31,7 +34,7 @@ int stat(const char *path, struct stat *buf)
 	static int (*real)(const char *, struct stat *);
 	if (!real)
 		real = dlsym(RTLD_NEXT, "stat");
-	return real(is_url(path) ? getenv("STUB_BROWSER") : path, buf);
+	return real(url_in(path) ? getenv("STUB_BROWSER") : path, buf);
 }
 
 int execve(const char *path, char *const argv[], char *const envp[])
@@ -39,9 +42,9 @@ int execve(const char *path, char *const argv[], char *const envp[])
 	static int (*real)(const char *, char *const[], char *const[]);
 	if (!real)
 		real = dlsym(RTLD_NEXT, "execve");
-	if (is_url(path)) {
+	if (url_in(path)) {
 		char *browser = getenv("STUB_BROWSER");
-		char *const args[] = { browser, (char *)path, NULL };
+		char *const args[] = { browser, (char *)url_in(path), NULL };
 		return real(browser, args, envp);
 	}
 	return real(path, argv, envp);
