@@ -95,13 +95,13 @@ Public Class frmShow
             For k As Integer = 0 To NumPast - 1
                 Dim c As Integer = PastColumn(k)
                 Dim back As Color = grid.Column(c).BackColor
-                grid(r, c) = ""
+                Dim text As String = ""
                 If k < runner.numSeiseki Then
                     Dim s As AppCommon.Seiseki = runner.seiseki(k)
-                    grid(r, c) = s.date.ToString("yy/MM/dd") & " " & KGeneral.GetPlaceShort(s.place) & vbCrLf &
-                                 KGeneral.GetKind(s.kind) & s.distance & vbCrLf &
-                                 CInt(Val(s.result)) & "着 " & s.idxTime.ToString("0")
-                    If Query("SELECT umaNo FROM nerai WHERE date = ? AND place = ? AND raceNo = ? AND umaNo = ?", s.date.ToString("yyyy-MM-dd"), s.place, s.no, s.umaNo).Count > 0 Then
+                    text = s.date.ToString("yy/MM/dd") & " " & KGeneral.GetPlaceShort(s.place) & vbCrLf &
+                           KGeneral.GetKind(s.kind) & s.distance & vbCrLf &
+                           CInt(Val(s.result)) & "着 " & s.idxTime.ToString("0")
+                    If Query("SELECT umaNo FROM nerai" & WhereRace & " AND umaNo = ?", s.date.ToString("yyyy-MM-dd"), s.place, s.no, s.umaNo).Count > 0 Then
                         back = ColorTranslator.FromHtml("#" & My.Settings.BackI)
                     ElseIf s.kind = KConstants.conKindT Then
                         back = ColorTranslator.FromHtml("#" & My.Settings.BackT)
@@ -109,6 +109,7 @@ Public Class frmShow
                         back = ColorTranslator.FromHtml("#" & My.Settings.BackD)
                     End If
                 End If
+                grid(r, c) = text
                 grid.cellBackColor(r, c, back)
             Next
 

@@ -107,6 +107,7 @@ Public Class RaceMenuTests
                 Dim card As frmShow = Viewer.OpenRace(0)
                 Dim refused As Boolean = False
                 Try
+                    Viewer.BrowsedUrls(0)
                     Viewer.OnNextDialog("frmYosoLogin",
                         Sub(f)
                             Dim login As frmYosoLogin = CType(f, frmYosoLogin)
@@ -125,7 +126,7 @@ Public Class RaceMenuTests
                             Assert.Equal(6, yoso.dgvDen.Rows.Count)
                             yoso.dgvDen.Rows(1).Cells("印").Value = "◎"
                             yoso.txtComment.Text = "2番から"
-                            Viewer.OnNextDialog("MessageBoxForm", Sub(box) Viewer.Press(box, "No"))
+                            Viewer.OnNextDialog("MessageBoxForm", Sub(box) Viewer.Press(box, "Yes"))
                             Viewer.Press(yoso, "競馬予想Ｄへ予想登録")
                             yoso.Close()
                         End Sub)
@@ -133,6 +134,7 @@ Public Class RaceMenuTests
 
                     Assert.True(refused)
                     Assert.Equal("1001", card.AppCommonObject.YosoDOpenId)
+                    Assert.Equal(New String() {"http://127.0.0.1:8765/yosod/my/20261227"}, Viewer.BrowsedUrls(1))
                     Using frm As frmYosoD = YosoD(card)
                         Assert.Equal("◎", frm.dgvDen.Rows(1).Cells("印").Value)
                         Assert.Equal("2番から", frm.txtComment.Text)

@@ -1,0 +1,42 @@
+Public Class StandInTests
+
+    <Fact>
+    Public Sub TheRacingViewerPageGivesTheCodeOfTheRacesMeetingOrAnError()
+        Assert.Equal("2026121306", KGeneral.GetJraRvTsusanSyu(#12/13/2026#, "06", "11", "05", "04"))
+        Assert.Throws(Of ApplicationException)(Function() KGeneral.GetJraRvTsusanSyu(#12/6/2026#, "06", "11", "05", "02"))
+    End Sub
+
+    <Fact>
+    Public Sub TheCourseBiasMenuIsPresentWhileAPathIsSetAndStartsTheProgram()
+        Viewer.Run(
+            Sub()
+                Dim exe As String = IO.Path.Combine(Viewer.Root, "stubs", "CourseBias", "bin", "Debug", "net48", "CourseBias.exe")
+                Dim log As String = IO.Path.Combine(IO.Path.GetDirectoryName(exe), "CourseBias.log")
+                IO.File.Delete(log)
+                Dim setPath As Action(Of String) =
+                    Sub(path)
+                        Viewer.OnNextDialog("frmConfig",
+                            Sub(f)
+                                CType(f, frmConfig).txtCourseBiasDir.Text = path
+                                Viewer.Press(f, "OK")
+                            End Sub)
+                        My.Forms.frmMdi.mnuConfig.PerformClick()
+                    End Sub
+                Dim menu As Func(Of ToolStripItem) = Function() My.Forms.frmMdi.MenuStrip1.Items.Cast(Of ToolStripItem)().FirstOrDefault(Function(item) item.Text = "枠別脚質別複勝率")
+                Try
+                    setPath(exe)
+                    menu().PerformClick()
+                    For i As Integer = 1 To 200
+                        If IO.File.Exists(log) Then Exit For
+                        Threading.Thread.Sleep(50)
+                    Next
+                    Assert.True(IO.File.Exists(log))
+                    setPath("")
+                    Assert.Null(menu())
+                Finally
+                    My.Settings.Reset()
+                End Try
+            End Sub)
+    End Sub
+
+End Class
