@@ -39,4 +39,34 @@ Public Class StandInTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub YosoDRefusesBadSqlAWrongPasswordAndAPassedRace()
+        Viewer.Run(
+            Sub()
+                Dim server As String = frmMdi.ConfigByHttp("KeibaYosoDServer")
+                Assert.Throws(Of ApplicationException)(Function() KGeneral.KeibaYosoDExecuteQuery("SELECT * FROM no_such_table", server))
+                For Each attempt As String() In {New String() {"sample", "wrong", "20261227"}, New String() {"sample", "sample-pass", "20261213"}}
+                    Dim account As New AppCommon With {.YosoDLoginId = attempt(0), .YosoDPass = attempt(1), .YosoDOpenId = "1001"}
+                    Using frm As New frmYosoD
+                        frm.AppCommonObject = account
+                        frm.RaceDate = Date.ParseExact(attempt(2), "yyyyMMdd", Nothing)
+                        frm.Place = "06"
+                        frm.No = "11"
+                        Assert.True(frm.Init())
+                        frm.Show()
+                        frm.dgvDen.Rows(0).Cells("印").Value = "○"
+                        Dim answered As Boolean = False
+                        Viewer.OnNextDialog("MessageBoxForm",
+                            Sub(box)
+                                answered = True
+                                Viewer.Press(box, "OK")
+                            End Sub)
+                        Viewer.Press(frm, "競馬予想Ｄへ予想登録")
+                        Assert.True(answered)
+                    End Using
+                    Assert.Equal(0, KGeneral.KeibaYosoDExecuteQuery("SELECT * FROM bm_yoso2 WHERE date = '" & attempt(2) & "' AND mark = '○'", server).Rows.Count)
+                Next
+            End Sub)
+    End Sub
+
 End Class
