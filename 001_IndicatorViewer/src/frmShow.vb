@@ -83,6 +83,9 @@ Public Class frmShow
         grid.IsShadow = My.Settings.IsShadow
         grid.IsAntiAlias = My.Settings.IsAntiAlias
         grid.IsBorder = True
+        Dim backT As Color = ColorTranslator.FromHtml("#" & My.Settings.BackT)
+        Dim backD As Color = ColorTranslator.FromHtml("#" & My.Settings.BackD)
+        Dim backI As Color = ColorTranslator.FromHtml("#" & My.Settings.BackI)
         For k As Integer = 0 To NumPast - 1
             grid.Column(PastColumn(k)).HeaderText = If(k = 0, "前走", (k + 1) & "走前")
         Next
@@ -102,11 +105,11 @@ Public Class frmShow
                            KGeneral.GetKind(s.kind) & s.distance & vbCrLf &
                            CInt(Val(s.result)) & "着 " & s.idxTime.ToString("0")
                     If Query("SELECT umaNo FROM nerai" & WhereRace & " AND umaNo = ?", s.date.ToString("yyyy-MM-dd"), s.place, s.no, s.umaNo).Count > 0 Then
-                        back = ColorTranslator.FromHtml("#" & My.Settings.BackI)
+                        back = backI
                     ElseIf s.kind = KConstants.conKindT Then
-                        back = ColorTranslator.FromHtml("#" & My.Settings.BackT)
+                        back = backT
                     ElseIf s.kind = KConstants.conKindD Then
-                        back = ColorTranslator.FromHtml("#" & My.Settings.BackD)
+                        back = backD
                     End If
                 End If
                 grid(r, c) = text
@@ -117,9 +120,9 @@ Public Class frmShow
             For Each other As AppCommon.Syussoba In _runners
                 If other.idxTotal > runner.idxTotal Then rank += 1
             Next
-            Dim fore As String = If(rank = 1, My.Settings.ForeH1, If(rank <= 3, My.Settings.ForeH2, My.Settings.ForeN))
+            Dim fore As Color = ColorTranslator.FromHtml("#" & If(rank = 1, My.Settings.ForeH1, If(rank <= 3, My.Settings.ForeH2, My.Settings.ForeN)))
             For c As Integer = 0 To grid.Columns - 1
-                grid.cellForeColor(r, c, ColorTranslator.FromHtml("#" & fore))
+                grid.cellForeColor(r, c, fore)
             Next
         Next
         grid.Refresh()
