@@ -15,7 +15,7 @@ Public Class MainWindowTests
     Public Sub StartBringsTheDatabaseToTheRequiredVersionOrRefusesIt()
         Viewer.Run(
             Sub()
-                My.Settings.DBName = "schema-test.db"
+                My.Settings("DBName") = "schema-test.db"
                 Try
                     Dim db As New AppCommon
                     IO.File.Delete(db.DBFileName)
@@ -41,7 +41,7 @@ Public Class MainWindowTests
                         Assert.True(frm.IsDisposed OrElse Not frm.Visible)
                     End Using
                 Finally
-                    My.Settings.DBName = My.Settings.Properties("DBName").DefaultValue.ToString
+                    My.Settings("DBName") = My.Settings.Properties("DBName").DefaultValue.ToString
                 End Try
             End Sub)
     End Sub
@@ -89,6 +89,9 @@ Public Class MainWindowTests
 
                     Assert.False(My.Settings.SeisekiRight)
                     Assert.Equal("0000FF", My.Settings.BackT)
+                    Dim saved As New My.MySettings
+                    Assert.False(saved.SeisekiRight)
+                    Assert.Equal("0000FF", saved.BackT)
                     Assert.Equal("前走", card.grid.Column(5).HeaderText)
                     Assert.StartsWith("26/12/13", card.grid(0, 5).ToString)
                     Assert.Equal(Color.Blue.ToArgb, Viewer.CellOf(card.grid, 0, 5).BackColor.ToArgb)

@@ -8,6 +8,7 @@ Friend Module Viewer
     Friend ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
     Private ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
     Private _thread As Threading.Thread
+    Private _stopping As Boolean
 
     ''' <summary>
     ''' Runs the body on the viewer's thread (My.Forms is that thread's) and throws what it throws.
@@ -21,11 +22,18 @@ Friend Module Viewer
                         Do
                             Dim item As Action = Nothing
                             If Work.TryTake(item, 20) Then item() Else Application.DoEvents()
-                        Loop
+                        Loop Until _stopping
                     End Sub)
                 _thread.SetApartmentState(Threading.ApartmentState.STA)
                 _thread.IsBackground = True
                 _thread.Start()
+                ' The runner unloads this domain at its end: the thread stops first, so that the
+                ' unload's abort cannot land in the viewer's drawing and hang the run.
+                AddHandler AppDomain.CurrentDomain.DomainUnload,
+                    Sub()
+                        _stopping = True
+                        _thread.Join(5000)
+                    End Sub
             End If
         End SyncLock
         Dim failure As Exception = Nothing

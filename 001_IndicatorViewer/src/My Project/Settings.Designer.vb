@@ -14,28 +14,22 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("IndicatorViewer.db")>  _
-        Public Property DBName() As String
+        Public ReadOnly Property DBName() As String
             Get
                 Return CType(Me("DBName"), String)
             End Get
-            Set
-                Me("DBName") = value
-            End Set
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8765/config.txt")>  _
-        Public Property ConfigUrl() As String
+        Public ReadOnly Property ConfigUrl() As String
             Get
                 Return CType(Me("ConfigUrl"), String)
             End Get
-            Set
-                Me("ConfigUrl") = value
-            End Set
         End Property
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
