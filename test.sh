@@ -8,7 +8,7 @@ root=$(pwd)
 dotnet build IndicatorViewer.slnx -nologo -v q || exit 1
 
 work=$(mktemp -d)
-python3 stubs/server.py --port 8765 --db "$work/yosod.db" > "$work/server.log" 2>&1 &
+python3 stubs/server.py --port 8765 --today 20261220 --db "$work/yosod.db" > "$work/server.log" 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null; rm -rf "$work"' EXIT
 for _ in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/8765) 2>/dev/null && break; sleep 0.2; done

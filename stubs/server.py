@@ -9,8 +9,9 @@ On 127.0.0.1:PORT it serves
 and, used as an HTTP proxy (http_proxy=http://127.0.0.1:PORT), the pages of jra.jp and prc.jp
 that JraHp and KGeneral.GetJraRvTsusanSyu read, from files under pages/, in Shift_JIS.
 
-Usage: server.py [--port PORT] [--db FILE]   (the database is made from sample/yosod_seed.sql
-when the file does not exist)
+Usage: server.py [--port PORT] [--db FILE] [--today YYYYMMDD]   (the database is made from
+sample/yosod_seed.sql when the file does not exist; a race before --today, default the real
+today, is a passed race)
 """
 import argparse, datetime, os, sqlite3, threading, urllib.parse
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
@@ -49,7 +50,7 @@ def execute_query(db, sql):
     return "\x01".join(parts)
 
 
-def update_yoso(db, form):
+def update_yoso(db, form, today):
     """[1] for a wrong id or pass, [2] for a race whose date has passed, else stores it: [0]."""
     get = lambda key: form.get(key, [""])[0]
     with LOCK, sqlite3.connect(db) as conn:
@@ -57,7 +58,7 @@ def update_yoso(db, form):
                             (get("id"), get("pass"))).fetchone()
         if user is None:
             return "[1]"
-        if get("date") < datetime.date.today().strftime("%Y%m%d"):
+        if get("date") < today:
             return "[2]"
         race = (user[0], get("date"), get("place"), get("race_no"))
         conn.execute("INSERT OR REPLACE INTO bm_yoso1 VALUES (?, ?, ?, ?, ?, ?, ?)",
@@ -110,7 +111,7 @@ class Handler(BaseHTTPRequestHandler):
         if path == "/mnt/executeQuery.php":
             return self.answer(200, execute_query(self.server.db, form.get("sql", [""])[0]))
         if path == "/mnt/updateYosoForC.php":
-            return self.answer(200, update_yoso(self.server.db, form))
+            return self.answer(200, update_yoso(self.server.db, form, self.server.today))
         self.answer(404, "not found")
 
 
@@ -118,12 +119,13 @@ def main():
     parser = argparse.ArgumentParser()
     parser.add_argument("--port", type=int, default=8765)
     parser.add_argument("--db", default=os.path.join(HERE, "yosod.db"))
+    parser.add_argument("--today", default=datetime.date.today().strftime("%Y%m%d"))
     args = parser.parse_args()
     if not os.path.exists(args.db):
         with sqlite3.connect(args.db) as conn:
             conn.executescript(open(os.path.join(HERE, "sample", "yosod_seed.sql"), encoding="utf-8").read())
     server = ThreadingHTTPServer(("127.0.0.1", args.port), Handler)
-    server.host, server.db = "127.0.0.1:%d" % args.port, args.db
+    server.host, server.db, server.today = "127.0.0.1:%d" % args.port, args.db, args.today
     server.serve_forever()
 
 

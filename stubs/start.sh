@@ -1,16 +1,16 @@
 #!/usr/bin/env bash
 # Starts IndicatorViewer as a new user would, with the stand-ins of stubs/: builds everything,
-# starts the stand-in server on 127.0.0.1:8765 unless one answers there, seeds the viewer's
-# database when it is new, and runs the viewer under Mono with http_proxy pointing at the server,
-# the stand-in browser (URLs logged in $BROWSER_LOG, default stubs/browser.log) and a display
-# (Xvfb when $DISPLAY is unset).
+# starts the stand-in server on 127.0.0.1:8765 (judging passed races by 2026-12-20) unless one
+# answers there, seeds the viewer's database when it is new, and runs the viewer under Mono with
+# http_proxy pointing at the server, the stand-in browser (URLs logged in $BROWSER_LOG, default
+# stubs/browser.log) and a display (Xvfb when $DISPLAY is unset).
 set -eu
 root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
 dotnet build IndicatorViewer.slnx -nologo -v q
 out="$root/001_IndicatorViewer/src/bin/Debug/net48"
 if ! (exec 3<>/dev/tcp/127.0.0.1/8765) 2>/dev/null; then
-    python3 stubs/server.py --port 8765 &
+    python3 stubs/server.py --port 8765 --today 20261220 &
     trap "kill $!" EXIT
     sleep 1
 fi
