@@ -6,7 +6,8 @@ namespace SpreadControlExample
 {
 	/// <summary>
 	/// The library's example: a grid with headers, values, cell colours, one merged block and one
-	/// struck-out row (IsKeshi); a click shows what HitTest answers for that point.
+	/// struck-out row (IsKeshi); a click shows what HitTest answers for that point, and a click or
+	/// an arrow key shows the CurrentCell.
 	/// </summary>
 	static class Program
 	{
@@ -48,7 +49,12 @@ namespace SpreadControlExample
 			grid.MouseClick += delegate(object sender, MouseEventArgs e)
 			{
 				SpreadControl.HitTestInfo info = grid.HitTest(e.X, e.Y);
-				answer.Text = "HitTest: " + info.Type + ", column " + info.Column + ", row " + info.Row;
+				answer.Text = "HitTest: " + info.Type + ", column " + info.Column + ", row " + info.Row
+					+ "; CurrentCell: column " + grid.CurrentCell.ColumnNumber + ", row " + grid.CurrentCell.RowNumber;
+			};
+			grid.KeyDown += delegate(object sender, KeyEventArgs e)
+			{
+				answer.Text = "CurrentCell: column " + grid.CurrentCell.ColumnNumber + ", row " + grid.CurrentCell.RowNumber;
 			};
 
 			form.Controls.Add(grid);

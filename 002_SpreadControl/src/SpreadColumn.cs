@@ -63,6 +63,24 @@ namespace SpreadControl
 		}
 
 		/// <summary>
+		/// The designer's InstanceDescriptor calls this constructor, so the parameter order must
+		/// stay in step with SpreadColumnConverter.
+		/// </summary>
+		public SpreadColumn(string headerText,Font headerFont,Color headerForecolor,Color headerBackcolor,Font font,Color forecolor,Color backcolor, int preferredColumnWidth,int preferredRowHeight)
+		{
+			// set the given values
+			_headerText = headerText;
+			_headerFont = headerFont;
+			_headerForecolor = headerForecolor;
+			_headerBackcolor = headerBackcolor;
+			_font = font;
+			_forecolor = forecolor;
+			_backcolor = backcolor;
+			_preferredColumnWidth = preferredColumnWidth;
+			_preferredRowHeight = preferredRowHeight;
+		}
+
+		/// <summary>
 		/// Releases resources (other than memory) held by the column
 		/// </summary>
 		public void Dispose()

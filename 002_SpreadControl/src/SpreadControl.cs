@@ -184,6 +184,8 @@ namespace SpreadControl
 			this.Leave += new System.EventHandler(this.SpreadControl_Leave);
 			this.Paint += new PaintEventHandler(this.SpreadControl_Paint);
 			this.MouseUp += new System.Windows.Forms.MouseEventHandler(this.SpreadControl_MouseUp);
+			this.PreviewKeyDown += new PreviewKeyDownEventHandler(this.SpreadControl_PreviewKeyDown);
+			this.KeyDown += new KeyEventHandler(this.SpreadControl_KeyDown);
 			this.ResumeLayout(false);
 
 		}
@@ -1716,6 +1718,44 @@ namespace SpreadControl
 
 		private void SpreadControl_MouseUp(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
+		}
+
+		/// <summary>
+		/// The arrow keys move the current cell, so they reach KeyDown instead of moving the focus.
+		/// </summary>
+		private void SpreadControl_PreviewKeyDown(object sender, PreviewKeyDownEventArgs e)
+		{
+			switch(e.KeyCode)
+			{
+				case Keys.Up:
+				case Keys.Down:
+				case Keys.Left:
+				case Keys.Right:
+					e.IsInputKey = true;
+					break;
+			}
+		}
+
+		private void SpreadControl_KeyDown(object sender, KeyEventArgs e)
+		{
+			switch(e.KeyCode)
+			{
+				case Keys.Up:
+					this.MoveUp();
+					break;
+				case Keys.Down:
+					this.MoveDown();
+					break;
+				case Keys.Left:
+					this.MoveLeft();
+					break;
+				case Keys.Right:
+					this.MoveRight();
+					break;
+				default:
+					return;
+			}
+			this.EnterControl();
 		}
 
 		/// <summary>

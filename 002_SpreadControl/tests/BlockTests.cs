@@ -1,5 +1,7 @@
 using System.ComponentModel;
 using System.ComponentModel.Design.Serialization;
+using System.Drawing;
+using System.Windows.Forms;
 using SpreadControl;
 using Xunit;
 
@@ -9,10 +11,27 @@ namespace SpreadControl.Tests
 {
 	public class BlockTests
 	{
-		// A 3 x 3 grid of 50 x 20 cells under a 12-pixel column header, with no row header.
-		private static SpreadControl NewGrid()
+		// Hands a key to the grid as the framework does: PreviewKeyDown, then KeyDown for an input key.
+		private class KeyedGrid : SpreadControl
 		{
-			SpreadControl grid = new SpreadControl();
+			public void Press(Keys key)
+			{
+				PreviewKeyDownEventArgs preview = new PreviewKeyDownEventArgs(key);
+				OnPreviewKeyDown(preview);
+				if (preview.IsInputKey || IsInputKey(key))
+					OnKeyDown(new KeyEventArgs(key));
+			}
+
+			public int[] Current
+			{
+				get { return new[] { CurrentCell.ColumnNumber, CurrentCell.RowNumber }; }
+			}
+		}
+
+		// A 3 x 3 grid of 50 x 20 cells under a 12-pixel column header, with no row header.
+		private static KeyedGrid NewGrid()
+		{
+			KeyedGrid grid = new KeyedGrid();
 			grid.SetBounds(0, 0, 300, 200);
 			grid.Columns = 3;
 			grid.Rows = 3;
@@ -81,6 +100,44 @@ namespace SpreadControl.Tests
 			InstanceDescriptor descriptor = (InstanceDescriptor)converter.ConvertTo(block, typeof(InstanceDescriptor));
 			CellRange copy = (CellRange)descriptor.Invoke();
 			Assert.Equal("1,2-3,4", converter.ConvertTo(copy, typeof(string)));
+		}
+
+		[Fact]
+		public void ColumnConverterDescribesTheColumnByItsNineValueConstructor()
+		{
+			SpreadColumn column = new SpreadColumn();
+			column.HeaderText = "指数";
+			column.HeaderFont = new Font(FontFamily.GenericSansSerif, 14);
+			column.HeaderForeColor = Color.Red;
+			column.HeaderBackColor = Color.Wheat;
+			column.Font = new Font(FontFamily.GenericMonospace, 9);
+			column.ForeColor = Color.Blue;
+			column.BackColor = Color.PaleGreen;
+			column.PreferredColumnWidth = 90;
+			column.PreferredRowHeight = 24;
+
+			InstanceDescriptor descriptor = (InstanceDescriptor)TypeDescriptor.GetConverter(column).ConvertTo(column, typeof(InstanceDescriptor));
+			SpreadColumn copy = (SpreadColumn)descriptor.Invoke();
+
+			System.Func<SpreadColumn, object[]> values = c => new object[] { c.HeaderText, c.HeaderFont, c.HeaderForeColor,
+				c.HeaderBackColor, c.Font, c.ForeColor, c.BackColor, c.PreferredColumnWidth, c.PreferredRowHeight };
+			Assert.Equal(values(column), values(copy));
+		}
+
+		[Fact]
+		public void ArrowKeysMoveTheCurrentCellAndDownStepsOverAMergedBlock()
+		{
+			KeyedGrid grid = NewGrid();
+			grid.BlockRange.Add(new CellRange(0, 0, 0, 1));
+
+			grid.Press(Keys.Right);
+			Assert.Equal(new[] { 1, 0 }, grid.Current);
+			grid.Press(Keys.Left);
+			Assert.Equal(new[] { 0, 0 }, grid.Current);
+			grid.Press(Keys.Down);
+			Assert.Equal(new[] { 0, 2 }, grid.Current);
+			grid.Press(Keys.Up);
+			Assert.Equal(new[] { 0, 0 }, grid.Current);
 		}
 	}
 }
