@@ -46,15 +46,15 @@ namespace SpreadControlExample
 			Label answer = new Label();
 			answer.SetBounds(10, 160, 400, 30);
 			answer.Text = "Click the grid.";
+			Func<string> current = () => "CurrentCell: column " + grid.CurrentCell.ColumnNumber + ", row " + grid.CurrentCell.RowNumber;
 			grid.MouseClick += delegate(object sender, MouseEventArgs e)
 			{
 				SpreadControl.HitTestInfo info = grid.HitTest(e.X, e.Y);
-				answer.Text = "HitTest: " + info.Type + ", column " + info.Column + ", row " + info.Row
-					+ "; CurrentCell: column " + grid.CurrentCell.ColumnNumber + ", row " + grid.CurrentCell.RowNumber;
+				answer.Text = "HitTest: " + info.Type + ", column " + info.Column + ", row " + info.Row + "; " + current();
 			};
 			grid.KeyDown += delegate(object sender, KeyEventArgs e)
 			{
-				answer.Text = "CurrentCell: column " + grid.CurrentCell.ColumnNumber + ", row " + grid.CurrentCell.RowNumber;
+				answer.Text = current();
 			};
 
 			form.Controls.Add(grid);
