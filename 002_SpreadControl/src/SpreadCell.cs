@@ -17,9 +17,11 @@ namespace SpreadControl
 		private int _columnNumber;
 		private int _rowNumber;
 		/// <summary>
-		/// Each cell creates its own Font object, and nothing here disposes it.
+		/// Every cell starts with one shared Font object; a font assigned later is shared too, so
+		/// nothing here disposes it.
 		/// </summary>
-		private Font _font =new Font("ＭＳ ゴシック",9f);
+		private static readonly Font defaultFont = new Font("ＭＳ ゴシック",9f);
+		private Font _font = defaultFont;
 		/// <summary>
 		/// new Color() is Color.Empty. Callers can read Empty as "not set" and fall back to the
 		/// column or row colors.

@@ -132,6 +132,8 @@ namespace SpreadControl
 				{
 					components.Dispose();
 				}
+				if (gBuf != null) gBuf.Dispose();
+				if (bitmap != null) bitmap.Dispose();
 			}
 			base.Dispose( disposing );
 		}
@@ -161,7 +163,10 @@ namespace SpreadControl
 		public void EndUpdate()
 		{
 			// Window描画に転送
-			CreateGraphics().DrawImageUnscaled(bitmap, 0, 0);
+			using (Graphics screen = CreateGraphics())
+			{
+				screen.DrawImageUnscaled(bitmap, 0, 0);
+			}
 			// isInUpdateにfalseをセット
 			isInUpdate = false;
 		}
@@ -200,7 +205,10 @@ namespace SpreadControl
 			
 			if(!this.isInUpdate )
 			{
-				this.CreateGraphics().DrawImageUnscaled(bitmap, 0, 0);
+				using (Graphics screen = this.CreateGraphics())
+				{
+					screen.DrawImageUnscaled(bitmap, 0, 0);
+				}
 			}
 		}
 
@@ -349,6 +357,7 @@ namespace SpreadControl
 					SolidBrush ksbrush = new SolidBrush(Color.FromArgb(100, Color.Black));
 					Rectangle ksrect = new Rectangle(t, v, w, h);
 					e.FillRectangle(ksbrush, ksrect); 
+					ksbrush.Dispose();
 				}
 			
 			
@@ -449,6 +458,7 @@ namespace SpreadControl
 					SolidBrush ksbrush = new SolidBrush(Color.FromArgb(100, Color.Black));
 					Rectangle ksrect = new Rectangle(t, v, w, h);
 					e.FillRectangle(ksbrush, ksrect); 
+					ksbrush.Dispose();
 				}
 			}
 
@@ -903,7 +913,7 @@ namespace SpreadControl
 		/// </summary>
 		/// <value>int</value>
 		[Category("配置")]
-		[DefaultValue(2)]
+		[DefaultValue(1)]
 		[RefreshProperties(RefreshProperties.All)]
 		[Description("行数を示します。")]
 		public int Rows
@@ -945,7 +955,7 @@ namespace SpreadControl
 		/// </summary>
 		/// <value>int</value>
 		[Category("配置")]
-		[DefaultValue(3)]
+		[DefaultValue(1)]
 		[RefreshProperties(RefreshProperties.All)]
 		[Description("列数を示します。")]
 		public int Columns
@@ -999,6 +1009,7 @@ namespace SpreadControl
 						this._column[i].Dispose();
 					}
 					this._column = value;
+					ResizeData();
 					ResizeDisplay();
 				}
 				else
@@ -1030,6 +1041,7 @@ namespace SpreadControl
 						this._row[i].Dispose();
 					}
 					this._row = value;
+					ResizeData();
 					ResizeDisplay();
 				}
 				else
@@ -1151,6 +1163,7 @@ namespace SpreadControl
 			set
 			{
 				this.rangecollection = value;
+				this.rangecollection.PropertyChange += new EventHandler(this.CellRange_PropertyChange);
 			}
 		}
 
@@ -1181,7 +1194,7 @@ namespace SpreadControl
 		/// </summary>
 		/// <value>bool</value>
 		[Category("配置")]
-		[DefaultValue(true)]
+		[DefaultValue(false)]
 		[Description("影有無")]
 		public bool IsShadow
 		{
@@ -1204,7 +1217,7 @@ namespace SpreadControl
 		/// </summary>
 		/// <value>bool</value>
 		[Category("配置")]
-		[DefaultValue(true)]
+		[DefaultValue(false)]
 		[Description("アンチエイリアス有無")]
 		public bool IsAntiAlias
 		{
@@ -1227,7 +1240,7 @@ namespace SpreadControl
 		/// </summary>
 		/// <value>bool</value>
 		[Category("配置")]
-		[DefaultValue(true)]
+		[DefaultValue(false)]
 		[Description("線有無")]
 		public bool IsBorder
 		{
@@ -1266,7 +1279,7 @@ namespace SpreadControl
 					// index is ignored on set and returns null on get.
 					if(!this._data[rowindex, columnindex].Equals(value))
 					{
-						this._data[rowindex, columnindex] = value;
+						this._data[rowindex, columnindex] = value ?? String.Empty;
 						this.refreshCell(GetGraphicsFromImage(), columnindex, rowindex);
 						
 					}
@@ -1564,6 +1577,8 @@ namespace SpreadControl
             // stands.
             if (!this._init)
             {
+                // Clears what the last drawing left outside the current rows and columns.
+                g.Clear(this.BackColor);
                 ////////////////////////////////////////////////////////////
                 // 列ヘッダー部分
                 ////////////////////////////////////////////////////////////
@@ -1597,6 +1612,7 @@ namespace SpreadControl
                         g.FillRectangle(headerbackbrush, headerrect);
                         g.DrawRectangle(headerpen, headerrect);
                         g.DrawString(this._column[j].HeaderText, this._column[j].HeaderFont, headerforebrush, headerrect);
+                        headerpen.Dispose(); headerforebrush.Dispose(); headerbackbrush.Dispose();
 
                     }
                 }
@@ -1634,6 +1650,7 @@ namespace SpreadControl
                         g.FillRectangle(headerbackbrush, headerrect);
                         g.DrawRectangle(headerpen, headerrect);
                         g.DrawString(this._row[i].HeaderText, this._row[i].HeaderFont, headerforebrush, headerrect);
+                        headerpen.Dispose(); headerforebrush.Dispose(); headerbackbrush.Dispose();
 
                     }
                 }

@@ -275,9 +275,10 @@ namespace SpreadControl
 				ConstructorInfo ci = typeof(SpreadRow).GetConstructor(
 					new Type[] { typeof(string),typeof(Font),typeof(Color),typeof(Color),typeof(int),typeof(int)});
 				// The argument order must match the constructor signature: text, font, fore color,
-				// back color, column width, row height.
+				// back color, column width, row height. IsKeshi is not among them, so the
+				// description is incomplete and the designer writes IsKeshi after the constructor.
 				if (ci != null) 
-					return new InstanceDescriptor(ci, new object[] { c.HeaderText,c.HeaderFont,c.HeaderForeColor,c.HeaderBackColor,c.PreferredColumnWidth,c.PreferredRowHeight});
+					return new InstanceDescriptor(ci, new object[] { c.HeaderText,c.HeaderFont,c.HeaderForeColor,c.HeaderBackColor,c.PreferredColumnWidth,c.PreferredRowHeight}, false);
 			}
 
 			// Note: Next line will also call default for null checking, so don't

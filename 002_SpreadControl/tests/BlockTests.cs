@@ -125,6 +125,44 @@ namespace SpreadControl.Tests
 		}
 
 		[Fact]
+		public void TheDesignerWritesEveryValueThatDiffersFromTheGridsOwn()
+		{
+			SpreadControl grid = new SpreadControl();
+			grid.Rows = 2;
+			grid.Columns = 3;
+			grid.IsShadow = true;
+			grid.IsBorder = true;
+			grid.IsAntiAlias = true;
+			PropertyDescriptorCollection properties = TypeDescriptor.GetProperties(grid);
+			foreach (string name in new[] { "Rows", "Columns", "IsShadow", "IsBorder", "IsAntiAlias" })
+				Assert.True(properties[name].ShouldSerializeValue(grid), name);
+
+			SpreadRow row = new SpreadRow();
+			row.IsKeshi = true;
+			InstanceDescriptor descriptor = (InstanceDescriptor)TypeDescriptor.GetConverter(row).ConvertTo(row, typeof(InstanceDescriptor));
+			// Either the constructor restores IsKeshi or the designer is left to write it.
+			Assert.True(((SpreadRow)descriptor.Invoke()).IsKeshi || !descriptor.IsComplete);
+		}
+
+		[Fact]
+		public void ANullCellAndArraysOfAnotherLengthDrawAndShrinkingClearsWhatIsLeft()
+		{
+			SpreadControl grid = NewGrid();
+			grid.cellBackColor(0, 2, Color.Red);
+			Bitmap drawn = new Bitmap(300, 200);
+			grid.DrawToBitmap(drawn, new Rectangle(0, 0, 300, 200));
+			Assert.Equal(Color.Red.ToArgb(), drawn.GetPixel(125, 22).ToArgb());
+
+			grid.Columns = 2;
+			grid[0, 0] = null;
+			grid[0, 0] = "x";
+			grid.Column = new[] { new SpreadColumn() };
+			grid.Row = new[] { new SpreadRow() };
+			grid.DrawToBitmap(drawn, new Rectangle(0, 0, 300, 200));
+			Assert.NotEqual(Color.Red.ToArgb(), drawn.GetPixel(125, 22).ToArgb());
+		}
+
+		[Fact]
 		public void ArrowKeysMoveTheCurrentCellAndDownStepsOverAMergedBlock()
 		{
 			KeyedGrid grid = NewGrid();
