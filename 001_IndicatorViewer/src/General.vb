@@ -65,18 +65,20 @@ Public Class General
         reqStream.Close()
 
         'サーバーからの応答を受信するためのWebResponseを取得
-        Dim res As System.Net.WebResponse = req.GetResponse()
+        Using res As System.Net.WebResponse = req.GetResponse()
         '応答データを受信するためのStreamを取得
         Dim resStream As System.IO.Stream = res.GetResponseStream()
 
         'テキストで返されてくる場合
         '受信して表示
-        Dim sr As New System.IO.StreamReader(resStream, enc)
+        Using sr As New System.IO.StreamReader(resStream, enc)
         Dim html As String = sr.ReadToEnd()
         '応答を閉じて接続を返す(閉じないと同じホストへの3回目の要求が待ち続ける)
         res.Close()
 
         Return html
+        End Using
+        End Using
 
     End Function
 
@@ -253,8 +255,8 @@ Public Class General
 
     'ファイルの暗号化
     Public Shared Sub EncryptFile(ByVal sInputFilename As String, ByVal sOutputFilename As String, ByVal sKey As String)
-    Dim fsInput As New System.IO.FileStream(sInputFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-    Dim fsEncrypted As New System.IO.FileStream(sOutputFilename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+    Using fsInput As New System.IO.FileStream(sInputFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+    Using fsEncrypted As New System.IO.FileStream(sOutputFilename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
     Dim DES As New System.Security.Cryptography.DESCryptoServiceProvider()
     DES.Key = System.Text.ASCIIEncoding.ASCII.GetBytes(sKey)
     DES.IV = System.Text.ASCIIEncoding.ASCII.GetBytes(sKey)
@@ -266,6 +268,8 @@ Public Class General
     cryptostream.Close()
     fsEncrypted.Close()
     fsInput.Close()
+    End Using
+    End Using
     End Sub
 
     'ファイルの複合化
@@ -278,18 +282,20 @@ Public Class General
         DES.IV = System.Text.ASCIIEncoding.ASCII.GetBytes(sKey)
 
         'Create a file stream To read the encrypted file back.
-        Dim fsread As New System.IO.FileStream(sInputFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+        Using fsread As New System.IO.FileStream(sInputFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         'Create a  DES decryptor from the DES instance.
         Dim desdecrypt As ICryptoTransform = DES.CreateDecryptor()
         'Create crypto stream set to read And do a DES decryption transform on incoming bytes.
         Dim cryptostreamDecr As New CryptoStream(fsread, desdecrypt, CryptoStreamMode.Read)
         'Write the contents of the decrypted file.
-        Dim fsDecrypted As New StreamWriter(sOutputFilename)
-        fsDecrypted.Write(New StreamReader(cryptostreamDecr).ReadToEnd())
+        Using fsDecrypted As New System.IO.FileStream(sOutputFilename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+        cryptostreamDecr.CopyTo(fsDecrypted)
         fsDecrypted.Flush()
         fsDecrypted.Close()
+        End Using
 
         fsread.Close()
+        End Using
 
     End Sub
 
@@ -485,7 +491,7 @@ Public Class General
     Public Shared Function Base64Decode(enc As String) As String
         Dim buf As Byte() = Convert.FromBase64String(enc)
 
-        Dim dec As String = System.Text.Encoding.ASCII.GetString(buf)
+        Dim dec As String = System.Text.Encoding.UTF8.GetString(buf)
 
         Return dec
     End Function
@@ -499,7 +505,7 @@ Public Class General
     Public Shared Function Base64Encode(dec As String) As String
         Dim buf As Byte() = New Byte(dec.Length) {}
 
-        buf = System.Text.Encoding.ASCII.GetBytes(dec)
+        buf = System.Text.Encoding.UTF8.GetBytes(dec)
 
         Dim enc As String = Convert.ToBase64String(buf)
 

@@ -140,7 +140,7 @@ Public Class JraHp
         '改行コードを調整
         html = Me.AdjustNewLine(retHtml)
 
-        Return retHtml
+        Return html
     End Function
 
     '=============================================

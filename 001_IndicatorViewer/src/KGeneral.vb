@@ -454,7 +454,7 @@ Public Class KGeneral
                 Return "巴国"
             Case "G0"
                 Return "香港"
-            Case "F2"
+            Case "G2"
                 Return "西国"
             Case "H0"
                 Return "西独"

@@ -84,9 +84,9 @@ Public Class frmMemo
         Dim sqlList As New ArrayList
         Dim strSql As String = ""
 
-        ' Deletes only when both boxes are now empty and both memos were non-empty before; any
-        ' other case, including clearing both, goes to INSERT OR REPLACE.
-        If (txtYosoMemo.Text.Equals("") And txtKekkaMemo.Text.Equals("") And Not prevYosoMemo.Equals("") And Not prevKekkaMemo.Equals("")) Then
+        ' Deletes when both boxes are now empty and a memo was stored before; any other case goes
+        ' to INSERT OR REPLACE.
+        If (txtYosoMemo.Text.Equals("") And txtKekkaMemo.Text.Equals("") And Not (prevYosoMemo.Equals("") And prevKekkaMemo.Equals(""))) Then
 
             ' 予想メモ・結果メモ共に空白の場合はレコードを削除する
             strSql = "DELETE FROM memo "
@@ -104,8 +104,8 @@ Public Class frmMemo
             strSql &= "'" & _date.ToString("yyyy-MM-dd") & "', "
             strSql &= "'" & Replace(_place, "'", "''") & "', "
             strSql &= "'" & Replace(_no, "'", "''") & "', "
-            strSql &= "'" & txtYosoMemo.Text.Replace("'", "''").Replace("\", "\\") & "', "
-            strSql &= "'" & txtKekkaMemo.Text.Replace("'", "''").Replace("\", "\\") & "'"
+            strSql &= "'" & txtYosoMemo.Text.Replace("'", "''") & "', "
+            strSql &= "'" & txtKekkaMemo.Text.Replace("'", "''") & "'"
             strSql &= ")"
         End If
 

@@ -511,8 +511,8 @@ Public Class frmResult
         sql = sql & "'" & Me._RaceDate.ToString("yyyy-MM-dd") & "', "
         sql = sql & "'" & SqlText(Me._Place) & "', "
         sql = sql & "'" & SqlText(Me._RaceNo) & "', "
-        sql = sql & "'" & Me.txtMemoYoso.Text.Replace("'", "''").Replace("\", "\\") & "', "
-        sql = sql & "'" & Me.txtMemoKekka.Text.Replace("'", "''").Replace("\", "\\") & "'"
+        sql = sql & "'" & Me.txtMemoYoso.Text.Replace("'", "''") & "', "
+        sql = sql & "'" & Me.txtMemoKekka.Text.Replace("'", "''") & "'"
         sql = sql & ")"
         sqlList.Add(sql)
 

@@ -180,9 +180,9 @@ Public Class frmYosoD
         End If
 
         Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("UTF-8")
-        Dim parameter As String = "id=" + Me.appCommon.YosoDLoginId
+        Dim parameter As String = "id=" + System.Web.HttpUtility.UrlEncode(Me.appCommon.YosoDLoginId, enc)
 
-        parameter &= "&pass=" + Me.appCommon.YosoDPass
+        parameter &= "&pass=" + System.Web.HttpUtility.UrlEncode(Me.appCommon.YosoDPass, enc)
         parameter &= "&date=" + Me._date.ToString("yyyyMMdd")
         parameter &= "&place=" + Me._place
         parameter &= "&race_no=" + Me._no
@@ -219,6 +219,7 @@ Public Class frmYosoD
         End Try
 
         If postResponse = "[0]" Then
+            Me._isEdited = False
             If MessageBox.Show("競馬予想Ｄに予想登録しました。" + vbCrLf + vbCrLf + "ブラウザで競馬予想Ｄのサイトを開き、自分の予想を見ますか？" + vbCrLf + "（ブログパーツのタグはサイトから取得できます。）", "登録完了", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                 System.Diagnostics.Process.Start(myYosoUrl)
             End If
@@ -229,8 +230,6 @@ Public Class frmYosoD
         Else
             MessageBox.Show("予想登録時に内部エラーが発生しました。")
         End If
-
-        Me._isEdited = False
     End Sub
 
     Private Sub dgvDen_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvDen.CellEnter

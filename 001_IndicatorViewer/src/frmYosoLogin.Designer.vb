@@ -128,7 +128,7 @@ Partial Class frmYosoLogin
         '
         'frmYosoLogin
         '
-        Me.AcceptButton = Me.btnCancel
+        Me.AcceptButton = Me.btnOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel

@@ -25,4 +25,21 @@ Public Class DaoTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EncryptedFilesAndBase64TextComeBackAsTheyWere()
+        Dim plain As String = IO.Path.GetTempFileName()
+        Dim bytes() As Byte = Text.Encoding.GetEncoding("Shift_JIS").GetBytes("中山 11R サンプル記念")
+        IO.File.WriteAllBytes(plain, bytes)
+        Try
+            General.EncryptFile(plain, plain & ".des", "sample08")
+            General.DecryptFile(plain & ".des", plain & ".txt", "sample08")
+            Assert.Equal(bytes, IO.File.ReadAllBytes(plain & ".txt"))
+        Finally
+            For Each file As String In {plain, plain & ".des", plain & ".txt"}
+                IO.File.Delete(file)
+            Next
+        End Try
+        Assert.Equal("サンプル記念", General.Base64Decode(General.Base64Encode("サンプル記念")))
+    End Sub
+
 End Class

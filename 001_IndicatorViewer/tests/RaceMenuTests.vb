@@ -52,7 +52,7 @@ Public Class RaceMenuTests
                         Sub(f)
                             Dim memo As frmMemo = CType(f, frmMemo)
                             Assert.Equal(6, memo.lstUmaName.Items.Count)
-                            memo.txtYosoMemo.Text = "本命は2番"
+                            memo.txtYosoMemo.Text = "本命は2番 C:\予想"
                             Viewer.Press(memo, "保存")
                             Viewer.Press(memo, "閉じる")
                         End Sub)
@@ -64,7 +64,7 @@ Public Class RaceMenuTests
                             Viewer.Press(f, "閉じる")
                         End Sub)
                     Viewer.Choose(card, 0, 0, "メモ")
-                    Assert.Equal("本命は2番", shown)
+                    Assert.Equal("本命は2番 C:\予想", shown)
                 Finally
                     card.Close()
                 End Try
@@ -81,10 +81,13 @@ Public Class RaceMenuTests
                     Viewer.OnNextDialog("frmResult",
                         Sub(f)
                             runners = CType(f, frmResult).lstResult.Items.Count
+                            CType(f, frmResult).txtMemoKekka.Text = "C:\結果"
+                            Viewer.Press(f, "レース後メモを保存")
                             Viewer.Press(f, "閉じる")
                         End Sub)
                     Viewer.Choose(card, 0, 9, "レース結果表示")
                     Assert.Equal(6, runners)
+                    Assert.Equal("C:\結果", card.AppCommonObject.DAO.ExecuteQuery("SELECT kekka FROM memo WHERE kekka <> ''").Tables(0).Rows(0)(0))
 
                     Dim seen As String = ""
                     Viewer.OnNextDialog("MessageBoxForm",
@@ -118,7 +121,7 @@ Public Class RaceMenuTests
                             refused = login.Visible AndAlso card.AppCommonObject.YosoDLoginId = ""
                             login.txtPass.Text = "sample-pass"
                             Viewer.OnNextDialog("MessageBoxForm", Sub(box) Viewer.Press(box, "OK"))
-                            Viewer.Press(login, "ログイン")
+                            login.AcceptButton.PerformClick()
                         End Sub)
                     Viewer.OnNextDialog("frmYosoD",
                         Sub(f)

@@ -40,12 +40,12 @@ Public Class StandInTests
     End Sub
 
     <Fact>
-    Public Sub YosoDRefusesBadSqlAWrongPasswordAndAPassedRace()
+    Public Sub YosoDRefusesBadSqlAWrongPasswordAndAPassedRaceAndTakesAnyPassword()
         Viewer.Run(
             Sub()
                 Dim server As String = frmMdi.ConfigByHttp("KeibaYosoDServer")
                 Assert.Throws(Of ApplicationException)(Function() KGeneral.KeibaYosoDExecuteQuery("SELECT * FROM no_such_table", server))
-                For Each attempt As String() In {New String() {"sample", "wrong", "20261227"}, New String() {"sample", "sample-pass", "20261213"}}
+                For Each attempt As String() In {New String() {"sample", "wrong", "20261227"}, New String() {"sample", "sample-pass", "20261213"}, New String() {"amp", "a&b=c+d", "20261227"}}
                     Dim account As New AppCommon With {.YosoDLoginId = attempt(0), .YosoDPass = attempt(1), .YosoDOpenId = "1001"}
                     Using frm As New frmYosoD
                         frm.AppCommonObject = account
@@ -55,16 +55,27 @@ Public Class StandInTests
                         Assert.True(frm.Init())
                         frm.Show()
                         frm.dgvDen.Rows(0).Cells("印").Value = "○"
-                        Dim answered As Boolean = False
+                        Dim answered As String = ""
                         Viewer.OnNextDialog("MessageBoxForm",
                             Sub(box)
-                                answered = True
-                                Viewer.Press(box, "OK")
+                                answered = box.Text
+                                Viewer.Press(box, If(answered = "登録完了", "No", "OK"))
                             End Sub)
                         Viewer.Press(frm, "競馬予想Ｄへ予想登録")
-                        Assert.True(answered)
+                        Assert.Equal(attempt(0) = "amp", answered = "登録完了")
+                        If attempt(0) <> "amp" Then
+                            ' A refused prediction is still unsaved: closing asks first.
+                            Dim asked As Boolean = False
+                            Viewer.OnNextDialog("MessageBoxForm",
+                                Sub(box)
+                                    asked = True
+                                    Viewer.Press(box, "Yes")
+                                End Sub)
+                            frm.Close()
+                            Assert.True(asked)
+                        End If
                     End Using
-                    Assert.Equal(0, KGeneral.KeibaYosoDExecuteQuery("SELECT * FROM bm_yoso2 WHERE date = '" & attempt(2) & "' AND mark = '○'", server).Rows.Count)
+                    Assert.Equal(If(attempt(0) = "amp", 1, 0), KGeneral.KeibaYosoDExecuteQuery("SELECT * FROM bm_yoso2 WHERE date = '" & attempt(2) & "' AND mark = '○'", server).Rows.Count)
                 Next
             End Sub)
     End Sub

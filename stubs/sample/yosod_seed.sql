@@ -9,6 +9,7 @@ CREATE TABLE bm_yoso2 (id TEXT, date TEXT, place TEXT, race_no TEXT, uma_name TE
   PRIMARY KEY (id, date, place, race_no, uma_name));
 
 INSERT INTO bm_yoso_user VALUES ('sample', 'sample-pass', '1001', 'サンプル予想者');
+INSERT INTO bm_yoso_user VALUES ('amp', 'a&b=c+d', '1002', '記号入りパスワードの予想者');
 
 INSERT INTO bm_den2 VALUES
  ('20261227', '06', '11', '1', '01', 'サンプルキング', '横山武史'),
