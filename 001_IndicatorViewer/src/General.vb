@@ -65,6 +65,7 @@ Public Class General
         reqStream.Close()
 
         'サーバーからの応答を受信するためのWebResponseを取得
+        '応答を閉じて接続を返す(閉じないと同じホストへの3回目の要求が待ち続ける)
         Using res As System.Net.WebResponse = req.GetResponse()
         '応答データを受信するためのStreamを取得
         Dim resStream As System.IO.Stream = res.GetResponseStream()
@@ -73,8 +74,6 @@ Public Class General
         '受信して表示
         Using sr As New System.IO.StreamReader(resStream, enc)
         Dim html As String = sr.ReadToEnd()
-        '応答を閉じて接続を返す(閉じないと同じホストへの3回目の要求が待ち続ける)
-        res.Close()
 
         Return html
         End Using
