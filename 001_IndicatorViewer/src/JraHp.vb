@@ -21,7 +21,7 @@ Public Class JraHp
     End Enum
 
     'メンバー変数
-    Private accessParh As String
+    Private accessPath As String
 
     '=============================================
     'パスを取得
@@ -30,9 +30,9 @@ Public Class JraHp
         ' Seiseki pages go through accessS and every other type through accessD. The same path is
         ' used both to find the link in the page and as the POST target.
         If type = EnumType.Seiseki Then
-            Me.accessParh = "/JRADB/accessS.html"
+            Me.accessPath = "/JRADB/accessS.html"
         Else
-            Me.accessParh = "/JRADB/accessD.html"
+            Me.accessPath = "/JRADB/accessD.html"
         End If
     End Sub
 
@@ -106,7 +106,7 @@ Public Class JraHp
                 ' getFlg is never reset, so once a line has matched the key, later doAction lines
                 ' qualify too until one holds the access path.
                 If getFlg Then
-                    Dim iPos As Integer = lineStr.IndexOf(Me.accessParh)
+                    Dim iPos As Integer = lineStr.IndexOf(Me.accessPath)
                     If iPos >= 0 Then
                         ' The parameter is the text between the first comma after the path and the
                         ' next ")", with quotes removed. For example,
@@ -135,7 +135,7 @@ Public Class JraHp
         End If
 
         'ページを取得
-        Dim retHtml As String = General.PostHttp((JraHp.TopUrl & Me.accessParh), "cname=" & param, "Shift_JIS")
+        Dim retHtml As String = General.PostHttp((JraHp.TopUrl & Me.accessPath), "cname=" & param, "Shift_JIS")
 
         '改行コードを調整
         html = Me.AdjustNewLine(retHtml)

@@ -211,7 +211,7 @@ Public Class KGeneral
     '　引数： 天気コード
     '　戻値： 天気
     '***********************************************************************************************************
-    Public Shared Function GetWether(ByVal pCode As String) As String
+    Public Shared Function GetWeather(ByVal pCode As String) As String
         Select Case pCode
             Case "1"
                 Return "晴"

@@ -135,7 +135,7 @@ Public Class frmResult
 
     Public Sub DspResult()
 
-        Dim zoku As String
+        Dim timeText As String
         Dim kekkaRaceDs As DataSet
         Dim kekkaUmaDs As DataSet
 
@@ -213,7 +213,7 @@ Public Class frmResult
 
                 ' フッダー情報の編集
                 ' 1. 天候
-                lblFooter.Append("天候:" & GetWether(.Item("weather").ToString))
+                lblFooter.Append("天候:" & GetWeather(.Item("weather").ToString))
                 ' 2. 馬場
                 lblFooter.Append(" 馬場:" & GetCond(.Item("cond").ToString))
                 ' 3. 馬場指数
@@ -354,17 +354,17 @@ Public Class frmResult
                 ' 13. 上がり
                 lvItem.SubItems.Add(String.Format("{0,2:##0}", Double.Parse(.Item("idxLast").ToString)))
                 ' 14. タイム
-                zoku = String.Format("{0:###0}", Integer.Parse(.Item("time").ToString))
+                timeText = String.Format("{0:###0}", Integer.Parse(.Item("time").ToString))
                 ' The time is an integer with its leading zeros lost. 1234 is shown as "1:23.4"
                 ' and 589 as "58.9"; any other length is left blank.
-                If zoku.Length = 4 Then
-                    zoku = zoku.Substring(0, 1) & ":" & zoku.Substring(1, 2) & "." & zoku.Substring(3)
-                ElseIf zoku.Length = 3 Then
-                    zoku = zoku.Substring(0, 2) & "." & zoku.Substring(2)
+                If timeText.Length = 4 Then
+                    timeText = timeText.Substring(0, 1) & ":" & timeText.Substring(1, 2) & "." & timeText.Substring(3)
+                ElseIf timeText.Length = 3 Then
+                    timeText = timeText.Substring(0, 2) & "." & timeText.Substring(2)
                 Else
-                    zoku = ""
+                    timeText = ""
                 End If
-                lvItem.SubItems.Add(zoku)
+                lvItem.SubItems.Add(timeText)
                 ' 15. 着差
                 lvItem.SubItems.Add(String.Format("{0:##0.0}", Double.Parse(.Item("chakusa").ToString)))
                 ' 16. 3F
