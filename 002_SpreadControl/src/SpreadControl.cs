@@ -220,8 +220,6 @@ namespace SpreadControl
 		/// </summary>
 		private Rectangle SetCell(Graphics e, int columnidx, int rowindex)
 		{
-			int a = rowindex;
-			int b = columnidx;
 			int v = 0;
 			int h = 0;
 			int w = 0;
@@ -264,15 +262,15 @@ namespace SpreadControl
 			//////////////////////////////////////////////////////////////
 			// 値取得
 			//////////////////////////////////////////////////////////////
-			Pen borderpen = new Pen(this._cell[a,b].BorderColor, this._cell[a,b].BorderWidth);
-			Brush forebrush = new SolidBrush(this._cell[a,b].ForeColor);
-			Brush backbrush = new SolidBrush(this._cell[a,b].BackColor);
+			Pen borderpen = new Pen(this._cell[rowindex,columnidx].BorderColor, this._cell[rowindex,columnidx].BorderWidth);
+			Brush forebrush = new SolidBrush(this._cell[rowindex,columnidx].ForeColor);
+			Brush backbrush = new SolidBrush(this._cell[rowindex,columnidx].BackColor);
 
 
 			//////////////////////////////////////////////////////////////
 			// ブロックチェック
 			//////////////////////////////////////////////////////////////
-			CellRange cellrange = this.SearchBlock(b,a);
+			CellRange cellrange = this.SearchBlock(columnidx,rowindex);
 
 
 			if(cellrange == null)
@@ -301,7 +299,7 @@ namespace SpreadControl
 				////////////////////////////////////////////////////////////
 				// 列幅
 				////////////////////////////////////////////////////////////
-				w = _column[b].PreferredColumnWidth;
+				w = _column[columnidx].PreferredColumnWidth;
 				
 				////////////////////////////////////////////////////////////
 				// セル矩形作成
@@ -336,7 +334,7 @@ namespace SpreadControl
 					cshadowrect.Y += 1;
 					cshadowrect.Height += 1;
 					cshadowrect.Width += 1;
-					e.DrawString(this._data[a,b].ToString(), this._cell[a,b].Font, shadowbrush, cshadowrect);
+					e.DrawString(this._data[rowindex,columnidx].ToString(), this._cell[rowindex,columnidx].Font, shadowbrush, cshadowrect);
 				}
 
 				////////////////////////////////////////////////////////////
@@ -347,7 +345,7 @@ namespace SpreadControl
 				// pixel of the next cell.
 				tstrrect.Height += 1;
 				tstrrect.Width += 1;
-				e.DrawString(this._data[a,b].ToString(), this._cell[a,b].Font, forebrush,tstrrect);
+				e.DrawString(this._data[rowindex,columnidx].ToString(), this._cell[rowindex,columnidx].Font, forebrush,tstrrect);
 
 				////////////////////////////////////////////////////////////
 				// 欠試線描画
@@ -362,7 +360,7 @@ namespace SpreadControl
 			
 			
 			}
-			else if((cellrange.Top == a) && (cellrange.Left == b))
+			else if((cellrange.Top == rowindex) && (cellrange.Left == columnidx))
 			{
 				//////////////////////////////////////////////////////////////////////
 				// ブロック描画
@@ -439,7 +437,7 @@ namespace SpreadControl
 					cshadowrect.Y += 1;
 					cshadowrect.Height += 1;
 					cshadowrect.Width += 1;
-					e.DrawString(this._data[a,b].ToString(), this._cell[a,b].Font, shadowbrush, cshadowrect);
+					e.DrawString(this._data[rowindex,columnidx].ToString(), this._cell[rowindex,columnidx].Font, shadowbrush, cshadowrect);
 				}
 
 				////////////////////////////////////////////////////////////
@@ -448,7 +446,7 @@ namespace SpreadControl
 				Rectangle tstrrect = new Rectangle(t, v, w, h);
 				tstrrect.Height += 1;
 				tstrrect.Width += 1;
-				e.DrawString(this._data[a,b].ToString(), this._cell[a,b].Font, forebrush,tstrrect);
+				e.DrawString(this._data[rowindex,columnidx].ToString(), this._cell[rowindex,columnidx].Font, forebrush,tstrrect);
 
 				////////////////////////////////////////////////////////////
 				// 欠試線描画
@@ -562,86 +560,86 @@ namespace SpreadControl
 		{
 
 			// for column
-			SpreadColumn[] a = new SpreadColumn[this._columns];
+			SpreadColumn[] newColumn = new SpreadColumn[this._columns];
 			for(int i=0; i<this._columns; i++)
 			{
 				if(i >= this._column.GetLength(0))
 				{
-					a[i] = new SpreadColumn();
+					newColumn[i] = new SpreadColumn();
 				}
 				else
 				{
-					a[i] = _column[i];
+					newColumn[i] = _column[i];
 					_column[i].Dispose();
 				}
-				a[i].PropertyChange += new EventHandler(this.SpreadControl_PropertyChange);
+				newColumn[i].PropertyChange += new EventHandler(this.SpreadControl_PropertyChange);
 			}
-			_column = a;
+			_column = newColumn;
 
 			// for row
-			SpreadRow[] b = new SpreadRow[this._rows];
+			SpreadRow[] newRow = new SpreadRow[this._rows];
 			for(int i=0; i<this._rows; i++)
 			{
 				if(i >= this._row.GetLength(0))
 				{
-					b[i] = new SpreadRow();
+					newRow[i] = new SpreadRow();
 				}
 				else
 				{
-					b[i] = _row[i];
+					newRow[i] = _row[i];
 					_row[i].Dispose();
 				}
-				b[i].PropertyChange += new EventHandler(this.SpreadControl_PropertyChange);
+				newRow[i].PropertyChange += new EventHandler(this.SpreadControl_PropertyChange);
 			}
-			_row = b;
+			_row = newRow;
 			
 			// for data
-			object[,] c = new object[this._rows, this._columns];
+			object[,] newData = new object[this._rows, this._columns];
 			for(int i=0; i<this._rows; i++)
 			{
 				for(int j=0; j<this._columns; j++)
 				{
 					if(i >= this._data.GetLength(0) || j >= this._data.GetLength(1))
 					{
-						c[i, j] = String.Empty;
+						newData[i, j] = String.Empty;
 					}
 					else
 					{
-						c[i, j] = this._data[i, j];
+						newData[i, j] = this._data[i, j];
 					}
 				}
 			}
-			this._data = c;
+			this._data = newData;
 			
 			// for cell
-			SpreadCell[,] d = new SpreadCell[this._rows, this._columns];
+			SpreadCell[,] newCell = new SpreadCell[this._rows, this._columns];
 			for(int i=0; i<this._rows; i++)
 			{
 				for(int j=0; j<this._columns; j++)
 				{
 					if(i >= this._cell.GetLength(0) || j >= this._cell.GetLength(1))
 					{
-						d[i, j] = new SpreadCell();
-						d[i, j].BackColor = this._column[j].BackColor;
-						d[i, j].ForeColor = this._column[j].ForeColor;
-						d[i, j].Font = this._column[j].Font;
-						d[i, j].BorderColor = this._borderColor;
-						d[i, j].BorderWidth = 1;
+						newCell[i, j] = new SpreadCell();
+						newCell[i, j].BackColor = this._column[j].BackColor;
+						newCell[i, j].ForeColor = this._column[j].ForeColor;
+						newCell[i, j].Font = this._column[j].Font;
+						newCell[i, j].BorderColor = this._borderColor;
+						newCell[i, j].BorderWidth = 1;
 					}
 					else
 					{
 						// Cells are copied field by field into new objects, so references taken to
 						// old SpreadCell objects no longer affect drawing.
-						d[i, j] = new SpreadCell();
-						d[i, j].BackColor = this._cell[i,j].BackColor;
-						d[i, j].ForeColor = this._cell[i,j].ForeColor;
-						d[i, j].Font = this._cell[i,j].Font;
-						d[i, j].BorderColor = this._cell[i,j].BorderColor;
-						d[i, j].BorderWidth = this._cell[i,j].BorderWidth;
+						newCell[i, j] = new SpreadCell();
+						newCell[i, j].BackColor = this._cell[i,j].BackColor;
+						newCell[i, j].ForeColor = this._cell[i,j].ForeColor;
+						newCell[i, j].Font = this._cell[i,j].Font;
+						newCell[i, j].BorderColor = this._cell[i,j].BorderColor;
+						newCell[i, j].BorderWidth = this._cell[i,j].BorderWidth;
 					}
 				}
 			}
-			this._cell = d;
+			this._cell = newCell;
 		}
 
 		private void EnterControl()
