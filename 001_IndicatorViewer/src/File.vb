@@ -14,8 +14,6 @@ Public Class ChildFormsMenuItem
         ' CType throws InvalidCastException unless the form is a frmShow, so only index-table
         ' windows may be passed in.
         Dim frm As frmShow = CType(form, frmShow)
-        Dim raceDenma = frm.Denma
-        Dim dtstart = raceDenma.date.ToString()
         Me.Text = "[指数表]" + frm.Denma.date.ToString("yy年MM月dd日(ddd)") + " " + KGeneral.GetPlace(frm.Denma.place) + frm.Denma.no + "R" + frm.Denma.name
 
         ' The form is kept so a click can bring that same window forward.

@@ -14,7 +14,7 @@ Public Class GZip
             inStream = New FileStream(inFile, FileMode.Open, FileAccess.Read, FileShare.Read)
             ' The whole file is read into memory. An empty file gives a zero-length array.
             Dim inData(inStream.Length - 1) As Byte
-            Dim len As Integer = inStream.Read(inData, 0, inData.Length)
+            inStream.Read(inData, 0, inData.Length)
             inStream.Close()
 
             Dim fs As MemoryStream = New MemoryStream()
@@ -72,13 +72,10 @@ Public Class GZip
     '=============================================
     Public Shared Sub Decompress(inFile As String, outFile As String)
 
-        Try
-            Dim outData() As Byte = DecompressToByte(inFile)
+        Dim outData() As Byte = DecompressToByte(inFile)
 
-            'ファイルに書き込み
-            WriteFile(outFile, outData, outData.Length)
-        Finally
-        End Try
+        'ファイルに書き込み
+        WriteFile(outFile, outData, outData.Length)
 
     End Sub
 

@@ -246,8 +246,7 @@ Public Class General
     ''' <remarks></remarks>
     Public Shared Function GetTextWidth(ByRef g As Graphics, ByRef font As Drawing.Font, ByVal len As Integer) As Integer
         Dim txt As String = New String("*"c, len)
-        Dim s As New SizeF()
-        s = g.MeasureString(txt, font)
+        Dim s As SizeF = g.MeasureString(txt, font)
 
         Return CInt(s.Width)
     End Function
@@ -502,9 +501,7 @@ Public Class General
     ''' <returns>Base64エンコードされた文字列</returns>
     ''' <remarks>・無効な文字がデータの中に含まれていた場合にもSystem.ArgumentNullExceptionが発生します</remarks>
     Public Shared Function Base64Encode(dec As String) As String
-        Dim buf As Byte() = New Byte(dec.Length) {}
-
-        buf = System.Text.Encoding.UTF8.GetBytes(dec)
+        Dim buf As Byte() = System.Text.Encoding.UTF8.GetBytes(dec)
 
         Dim enc As String = Convert.ToBase64String(buf)
 
