@@ -188,7 +188,7 @@ Public Class frmResult
                 ' 13. 副題
                 lblHeader.Append(" " & StrConv(.Item("raceName").ToString, VbStrConv.Narrow))
                 ' 14. グレード
-                If .Item("grade").ToString.Equals("A") Or .Item("grade").ToString.Equals("B") Or .Item("grade").ToString.Equals("C") Then
+                If .Item("grade").ToString.Equals(KConstants.conGradeG1) Or .Item("grade").ToString.Equals(KConstants.conGradeG2) Or .Item("grade").ToString.Equals(KConstants.conGradeG3) Then
                     ' Only grades A, B and C are added to the header.
                     lblHeader.Append(" " & GetGrade(.Item("grade").ToString))
                 End If
